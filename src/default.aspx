@@ -1,0 +1,2 @@
+<%@ Page Language="vb" %>
+Signed in as <%= Session("username") %>
