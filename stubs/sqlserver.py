@@ -14,7 +14,7 @@ for path in sys.argv[1:]:
 
 COLLATION = bytes.fromhex('0904d00034')
 REPLIES = {18: bytes.fromhex('00000b000601001100 01ff 0e0000000000 02'),
-           16: bytes.fromhex('e3080007 05 0904d00034 00 ad0a00 01 74000004 00 0b000000 fd') + bytes(12)}
+           16: bytes.fromhex('e3080007 05') + COLLATION + bytes.fromhex('00 ad0a00 01 74000004 00 0b000000 fd') + bytes(12)}
 
 def ucs2(value, form='<H', unit=1):
     data = str(value).encode('utf-16le')
