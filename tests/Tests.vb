@@ -16,12 +16,13 @@ Module Tests
     End Function
 
     Function Main() As Integer
-        Dim failed = {
+        Dim passed = {
             Post("clerk", "clerk123").EndsWith("default.aspx") AndAlso Client.GetStringAsync(New Uri(Site, "default.aspx")).Result.Contains("clerk"),
             Post("clerk", "wrong").Contains("Incorrect User ID or password, Enter your correct UserID and password!") AndAlso
                 Post("", "clerk123").Contains("Enter your User ID !") AndAlso Post("clerk", "   ").Contains("Enter your password !")
-        }.Count(Function(passed) Not passed)
-        Console.WriteLine($"{2 - failed} passed, {failed} failed")
+        }
+        Dim failed = passed.Count(Function(ok) Not ok)
+        Console.WriteLine($"{passed.Length - failed} passed, {failed} failed")
         Return failed
     End Function
 End Module
